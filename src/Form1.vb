@@ -89,7 +89,14 @@ Public Class Form1
         ' Send the request (otherwise nothing happens)
         ' If you're passing large amounts of data to the endpoint,
         ' you should do the request stream BEFORE closing the connection
-        Dim temp As WebResponse = request.GetResponse()
+        ' An error status such as 401 or 404 still comes after the handshake, so its response
+        ' serves as well.
+        Dim temp As WebResponse
+        Try
+            temp = request.GetResponse()
+        Catch ex As WebException When ex.Response IsNot Nothing
+            temp = ex.Response
+        End Try
         Try
             ' Close the Connection Group, destroying the service point
             servicePoint.CloseConnectionGroup(UUID)

@@ -1,7 +1,8 @@
 ' Stand-in for the work-order REST server that Form1 talks to, which can't be had here.
 ' It serves http://localhost:PORT/ (PORT from the first argument, 4071 by default) and keeps the
 ' work orders in memory. Activities, flat bookings, stamp records and the first work orders come
-' from data.json beside it; the sums are computed from them on each request.
+' from data.json beside it; the sums are computed from them on each request. Any other path,
+' the bare base URL among them, gets 404.
 Imports System.IO
 Imports System.Net
 Imports System.Text
@@ -50,7 +51,6 @@ Public Class WorkOrderServer
 
     Private Function Answer(request As HttpListenerRequest, ByRef status As Integer) As String
         Dim path = request.Url.AbsolutePath
-        If path = "/" Then Return "work-order server stand-in"
         If path.StartsWith("/api/v1/") AndAlso String.IsNullOrEmpty(request.Headers("x-api-token")) Then
             status = 401
             Return "missing x-api-token"
