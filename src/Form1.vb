@@ -32,8 +32,7 @@ Public Class Form1
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
         'Zertifikat von der Webseite abrufen:
-        Dim oX509Certificate As X509Certificate = New X509Certificate()
-        oX509Certificate = GetSSLCertificate(base_url)
+        Dim oX509Certificate As X509Certificate = GetSSLCertificate(base_url)
 
         If IsNothing(urL_parameter) Then urL_parameter = ""
         ' Makes sure the query starts with "?". Only the first "&" is replaced, so
@@ -56,12 +55,11 @@ Public Class Form1
         Dim stream As Stream = response.GetResponseStream()
         Dim sr As StreamReader = New StreamReader(stream)
         Dim content As String = sr.ReadToEnd()
-        Dim tmpReturnString = content
 
         sr.Close()
         response.Close()
 
-        Return tmpReturnString
+        Return content
     End Function
 
     ''' <summary>
@@ -184,8 +182,7 @@ Public Class Form1
         ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
         'Zertifikat von der Webseite abrufen:
-        Dim oX509Certificate As X509Certificate = New X509Certificate()
-        oX509Certificate = GetSSLCertificate(base_url)
+        Dim oX509Certificate As X509Certificate = GetSSLCertificate(base_url)
 
         Dim request As HttpWebRequest = TryCast(WebRequest.Create(base_url & api_Url & urL_parameter), HttpWebRequest)
 
@@ -218,8 +215,7 @@ Public Class Form1
                 Using responseStream = request.GetResponse().GetResponseStream()
                     'Schreibe die Antwort
                     Using reader = New IO.StreamReader(responseStream)
-                        Dim replyText = reader.ReadToEnd()
-                        receivedText = replyText
+                        receivedText = reader.ReadToEnd()
 
                     End Using
                 End Using
