@@ -78,7 +78,7 @@ Public Class Form1
         ' Form us a unique UUID for the service point to live in
         Dim uri As New Uri(url)
         Dim servicePoint As ServicePoint = ServicePointManager.FindServicePoint(uri)
-        Dim UUID As [String] = Guid.NewGuid().ToString()
+        Dim UUID As String = Guid.NewGuid().ToString()
         ' Create a web request, passing the UUID so it gets its own avenue
         Dim request As HttpWebRequest = DirectCast(WebRequest.Create(uri), HttpWebRequest)
         ' The connection gets its own group, so closing that group below drops only this
@@ -100,7 +100,7 @@ Public Class Form1
             servicePoint.CloseConnectionGroup(UUID)
             Return servicePoint.Certificate
         Finally
-            If temp IsNot Nothing Then DirectCast(temp, IDisposable).Dispose()
+            If temp IsNot Nothing Then temp.Dispose()
         End Try
     End Function
 
