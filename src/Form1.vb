@@ -89,18 +89,18 @@ Public Class Form1
         ' you should do the request stream BEFORE closing the connection
         ' An error status such as 401 or 404 still comes after the handshake, so its response
         ' serves as well.
-        Dim temp As WebResponse
+        Dim response As WebResponse
         Try
-            temp = request.GetResponse()
+            response = request.GetResponse()
         Catch ex As WebException When ex.Response IsNot Nothing
-            temp = ex.Response
+            response = ex.Response
         End Try
         Try
             ' Close the Connection Group, destroying the service point
             servicePoint.CloseConnectionGroup(UUID)
             Return servicePoint.Certificate
         Finally
-            If temp IsNot Nothing Then temp.Dispose()
+            If response IsNot Nothing Then response.Dispose()
         End Try
     End Function
 
