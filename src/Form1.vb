@@ -18,11 +18,11 @@ Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Sends a GET to base_url &amp; api_Url &amp; urL_parameter with the token header and returns
+    ''' Sends a GET to base_url &amp; api_Url &amp; url_parameter with the token header and returns
     ''' the response body as text. A non-success status throws a WebException, which nothing here
     ''' catches.
     ''' </summary>
-    Public Shared Function getJSONData(AktToken As String, base_url As String, api_Url As String, urL_parameter As String) As String
+    Public Shared Function getJSONData(AktToken As String, base_url As String, api_Url As String, url_parameter As String) As String
         'Zertifikat-Validierung akzeptieren:
         ServicePointManager.ServerCertificateValidationCallback = New System.Net.Security.RemoteCertificateValidationCallback(AddressOf AcceptCert)
 
@@ -34,14 +34,14 @@ Public Class Form1
         'Zertifikat von der Webseite abrufen:
         Dim oX509Certificate As X509Certificate = GetSSLCertificate(base_url)
 
-        If IsNothing(urL_parameter) Then urL_parameter = ""
+        If IsNothing(url_parameter) Then url_parameter = ""
         ' Makes sure the query starts with "?". Only the first "&" is replaced, so
         ' "&offset=1&limit=10" becomes "?offset=1&limit=10". Nothing or "" gives no query at all.
-        If urL_parameter.Contains("?") = False And urL_parameter.Contains("&") = True Then
+        If url_parameter.Contains("?") = False And url_parameter.Contains("&") = True Then
             Dim regex As New Regex("&")
-            urL_parameter = regex.Replace(urL_parameter, "?", 1)
+            url_parameter = regex.Replace(url_parameter, "?", 1)
         End If
-        Dim request As HttpWebRequest = TryCast(WebRequest.Create(base_url & api_Url & urL_parameter), HttpWebRequest)
+        Dim request As HttpWebRequest = TryCast(WebRequest.Create(base_url & api_Url & url_parameter), HttpWebRequest)
 
         If Not IsNothing(oX509Certificate) Then
             request.ClientCertificates.Add(oX509Certificate)
@@ -174,7 +174,7 @@ Public Class Form1
     ''' Unlike getJSONData, this returns the exception message as text instead of throwing.
     ''' </summary>
     Private Function SendRequest(AktToken As String, base_url As String, api_Url As String,
-                                 urL_parameter As String, jsonDataBytes As Byte(), contentType As String, method As String) As String
+                                 url_parameter As String, jsonDataBytes As Byte(), contentType As String, method As String) As String
         'Zertifikat-Validierung akzeptieren:
         ServicePointManager.ServerCertificateValidationCallback = New System.Net.Security.RemoteCertificateValidationCallback(AddressOf AcceptCert)
 
@@ -184,7 +184,7 @@ Public Class Form1
         'Zertifikat von der Webseite abrufen:
         Dim oX509Certificate As X509Certificate = GetSSLCertificate(base_url)
 
-        Dim request As HttpWebRequest = TryCast(WebRequest.Create(base_url & api_Url & urL_parameter), HttpWebRequest)
+        Dim request As HttpWebRequest = TryCast(WebRequest.Create(base_url & api_Url & url_parameter), HttpWebRequest)
 
         If Not IsNothing(oX509Certificate) Then
             request.ClientCertificates.Add(oX509Certificate)
